@@ -40,7 +40,7 @@ Namespace Localization
                 End If
             End If
 
-            For Each dir In FileIO.FileSystem.GetDirectories(AppDomain.CurrentDomain.BaseDirectory)
+            For Each dir As String In FileIO.FileSystem.GetDirectories(AppDomain.CurrentDomain.BaseDirectory)
                 Try
                     ' Each subfolder of the program folder named like a culture, such as "de",
                     ' counts as a satellite language. Other folders throw and are skipped.
