@@ -95,7 +95,7 @@ Public Class SQLMMComponent
     End Sub
     Public Overrides Sub RefreshLocalFileData(version As InstallableVersion)
         Try
-            If version Is Nothing Or MyBase.InstallerFileName Is Nothing Then
+            If version Is Nothing Then
                 Me.canInstall = False
                 Exit Sub
             End If
