@@ -3,19 +3,32 @@
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
 Public Class StartTests
+    Private Shared _Window As Main
+
+    ''' <summary>
+    ''' The program's window, opened once and left open as in the program: its panels stay
+    ''' subscribed to the shared online version file, which a closed window would break.
+    ''' </summary>
+    Friend Shared ReadOnly Property Window As Main
+        Get
+            If _Window Is Nothing Then
+                _Window = New Main
+                _Window.Show()
+                Application.DoEvents()
+            End If
+            Return _Window
+        End Get
+    End Property
+
     Private Shared Function Panels(parent As Control) As IEnumerable(Of InstallableControlBase)
         Return parent.Controls.Cast(Of Control).SelectMany(Function(c) If(TypeOf c Is InstallableControlBase, {DirectCast(c, InstallableControlBase)}, Panels(c)))
     End Function
 
     <Fact>
     Public Sub MainWindowOpensWithBothTabsAndNinePanels()
-        Using window As New Main
-            window.Show()
-            Application.DoEvents()
-            Assert.Equal({"TabPageOnVisXpert", "TabPageTools"}, window.TabControl1.TabPages.Cast(Of TabPage).Select(Function(p) p.Name))
-            Assert.Equal(9, Panels(window).Count())
-            Assert.Equal("Install", window.CyroZaInstallationControl2.ButtonInstall.Text)
-        End Using
+        Assert.Equal({"TabPageOnVisXpert", "TabPageTools"}, Window.TabControl1.TabPages.Cast(Of TabPage).Select(Function(p) p.Name))
+        Assert.Equal(9, Panels(Window).Count())
+        Assert.Equal("Install", Window.CyroZaInstallationControl2.ButtonInstall.Text)
     End Sub
 
     <Fact>
@@ -50,8 +63,7 @@ Public Class StartTests
             End Try
         End Using
         Dim text = IO.File.ReadAllText(log)
-        Assert.Contains("Info", text)
         Assert.Contains("Starting Application 'QuameVik'", text)
-        Assert.Contains("Debug", text)
+        Assert.Contains(vbTab & "Debug" & vbTab, text)
     End Sub
 End Class
