@@ -23,13 +23,14 @@ Namespace Settings
         End Property
 
         Public Sub New(commandLine As String)
-            For Each word In SplitWords(commandLine)
+            ' Mono quotes a whole argument that holds a space: "-URL=a b" as well as -URL="a b".
+            For Each word In SplitWords(commandLine).Select(Function(w) w.Replace("""", ""))
                 If word.StartsWith("/") OrElse word.StartsWith("-") Then
                     Dim separator = word.IndexOf("="c)
                     If separator < 0 Then
                         _Items(word.Substring(1)) = ""
                     Else
-                        _Items(word.Substring(1, separator - 1)) = word.Substring(separator + 1).Replace("""", "")
+                        _Items(word.Substring(1, separator - 1)) = word.Substring(separator + 1)
                     End If
                 End If
             Next
