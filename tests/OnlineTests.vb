@@ -73,6 +73,21 @@ Public Class OnlineTests
     End Sub
 
     <Fact>
+    Public Sub UpdaterHelperReplacesTheProgramAndStartsIt()
+        Dim writeHelper = GetType(ApplicationUpdater).GetMethod("WriteHelperToDisk", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static)
+        Dim helper = CStr(writeHelper.Invoke(Nothing, Nothing))
+        Dim folder = IO.Path.Combine(IO.Path.GetTempPath(), "update test " & Guid.NewGuid().ToString())
+        Dim program = IO.Path.Combine(folder, "Program.exe")
+        IO.Directory.CreateDirectory(folder)
+        IO.File.WriteAllText(program, "old build")
+        ' The served stand-in setup takes the program's place; started, it writes Program.exe.args.
+        Process.Start(helper, String.Format("-URL=""{0}"" -File=""{1}"" -StartFile=""{1}""", "https://downloads.example/AnyDesk.exe", program)).Dispose()
+        WaitFor(Function() IO.File.Exists(program & ".args"))
+        Assert.Equal("old build", IO.File.ReadAllText(program & ".old"))
+        IO.Directory.Delete(folder, True)
+    End Sub
+
+    <Fact>
     Public Sub UninstallEntryMarksTheProductInstalled()
         Const Key = "SOFTWARE\Microsoft\Windows\CurrentVersion\Uninstall\CyroZa"
         Dim machine = RegistryKey.OpenBaseKey(RegistryHive.LocalMachine, RegistryView.Registry32)

@@ -36,11 +36,13 @@ Public Class RuleTests
 
     <Fact>
     Public Sub CommandLineSwitchesAreReadInEveryForm()
-        Dim parser As New CommandLineParser("""C:\Program Files\QuameVik.exe"" /DEBUG -URL=""https://downloads.example/Install Center/a.exe"" -AutoUpdateOnStartupCmdLineExitCode=""0")
+        ' Windows passes the command line as typed; Mono quotes each argument that holds a space.
+        Dim parser As New CommandLineParser("""C:\Program Files\QuameVik.exe"" /DEBUG -URL=""https://downloads.example/Install Center/a.exe"" ""-File=/opt/Install Center/QuameVik.exe"" -AutoUpdateOnStartupCmdLineExitCode=""0")
         Assert.True(parser.Items.ContainsKey("debug"))
         Assert.Equal("", parser.Item("Debug"))
         Assert.Equal("https://downloads.example/Install Center/a.exe", parser.Item("url"))
+        Assert.Equal("/opt/Install Center/QuameVik.exe", parser.Item("File"))
         Assert.Equal(0, CInt(parser.Item("AutoUpdateOnStartupCmdLineExitCode")))
-        Assert.Equal(3, parser.Items.Count)
+        Assert.Equal(4, parser.Items.Count)
     End Sub
 End Class
