@@ -65,7 +65,7 @@ Namespace Localization
          Dim OldCulture = System.Globalization.CultureInfo.CurrentUICulture
 
          'Changing the UICulture and the Culture of the app
-         My.Application.ChangeUICulture(Culture.Name)
+         Threading.Thread.CurrentThread.CurrentUICulture = Culture
          ' The UI culture takes the passed culture as it is, even a neutral one. The formatting
          ' culture must be specific, so "de" is widened, for example to "de-DE".
          My.Application.ChangeCulture(GetSpecificCultureFromNeutralCulture(Culture).Name)
