@@ -3,33 +3,19 @@
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
 Public Class StartTests
-    Private Shared _Window As Main
-
-    ''' <summary>
-    ''' The program's window, opened once and left open as in the program: its panels stay
-    ''' subscribed to the shared online version file, which a closed window would break.
-    ''' </summary>
-    Friend Shared ReadOnly Property Window As Main
-        Get
-            If _Window Is Nothing Then
-                _Window = New Main
-                _Window.Show()
-                Application.DoEvents()
-            End If
-            Return _Window
-        End Get
-    End Property
-
     Private Shared Function Panels(parent As Control) As IEnumerable(Of InstallableControlBase)
         Return parent.Controls.Cast(Of Control).SelectMany(Function(c) If(TypeOf c Is InstallableControlBase, {DirectCast(c, InstallableControlBase)}, Panels(c)))
     End Function
 
     <Fact>
     Public Sub MainWindowOpensWithBothTabsAndNinePanels()
-        Assert.Equal({"TabPageOnVisXpert", "TabPageTools"}, Window.TabControl1.TabPages.Cast(Of TabPage).Select(Function(p) p.Name))
-        Assert.Equal(9, Panels(Window).Count())
-        Assert.Equal("Install", Window.CyroZaInstallationControl2.ButtonInstall.Text)
+        Assert.Equal({"TabPageOnVisXpert", "TabPageTools", "9", "Install"}, ProgramWindow.Inspect(AddressOf TabsAndPanels))
     End Sub
+
+    Private Shared Function TabsAndPanels(window As Main) As String()
+        Dim tabs = window.TabControl1.TabPages.Cast(Of TabPage).Select(Function(p) p.Name)
+        Return tabs.Concat({Panels(window).Count().ToString(), window.CyroZaInstallationControl2.ButtonInstall.Text}).ToArray()
+    End Function
 
     <Fact>
     Public Sub SavedSettingIsReadByTheNextSettingsInstance()
