@@ -1,3 +1,4 @@
+Imports QuameVik.Logging
 Imports QuameVik.Settings
 Imports QuameVik.Strings
 
@@ -44,5 +45,19 @@ Public Class RuleTests
         Assert.Equal("/opt/Install Center/QuameVik.exe", parser.Item("File"))
         Assert.Equal(0, CInt(parser.Item("AutoUpdateOnStartupCmdLineExitCode")))
         Assert.Equal(4, parser.Items.Count)
+    End Sub
+
+    <Fact>
+    Public Sub LogFileRollsOverOncePastItsSize()
+        Dim file = IO.Path.GetTempFileName()
+        Dim listener As New RollingFileTraceListener(file)
+        listener.Write(New String("x"c, CInt(RollingFileTraceListener.MaxFileSize)))
+        listener.WriteLine("still in the first file")
+        Assert.False(IO.File.Exists(file & ".1"))
+        listener.WriteLine("first line of the next file")
+        Assert.Equal("first line of the next file" & Environment.NewLine, IO.File.ReadAllText(file))
+        Assert.EndsWith("still in the first file" & Environment.NewLine, IO.File.ReadAllText(file & ".1"))
+        IO.File.Delete(file)
+        IO.File.Delete(file & ".1")
     End Sub
 End Class
