@@ -218,7 +218,7 @@ Public Class SQLComponent
     Public Shared Sub SetStandardUserPermission()
 
         Try
-            Dim myFile As String = "-S .\GRAPHPIC -Q ""declare @UserName nvarchar(128) set @UserName = suser_sname(0x01020000000000052000000021020000)EXEC master..sp_addsrvrolemember @loginame = @UserName, @rolename = N'sysadmin'"""
+            Dim myFile As String = "-S .\GRAPHPIC -Q ""declare @UserName nvarchar(128) set @UserName = suser_sname(0x01020000000000052000000021020000)EXEC master..sp_addsrvrolemember @loginame = @UserName, @rolename = N'dbcreator'"""
 
             Dim sqlCMDStart As New System.Diagnostics.ProcessStartInfo("sqlcmd.exe", myFile)
 

@@ -70,6 +70,23 @@ Public Class OnlineTests
         Finally
             IO.File.Delete(setup & ".exitcode")
         End Try
+
+        ' After SQL Server's setup, sqlcmd (here the stand-in setup, which Mono finds in the working
+        ' folder) gives the local users group a server role that does not control the server.
+        Dim sqlcmd = IO.Path.Combine(SetupDir, "sqlcmd.exe")
+        IO.File.Copy(setup, sqlcmd, True)
+        IO.File.Copy(setup, IO.Path.Combine(SetupDir, "SQLEXPR_2022_64_EN.exe"), True)
+        IO.File.Delete(sqlcmd & ".args")
+        Dim workingFolder = Environment.CurrentDirectory
+        Environment.CurrentDirectory = SetupDir
+        Try
+            Dim sql As New SQLComponent
+            sql.Install(sql.OnlineVersions.First())
+            WaitFor(Function() IO.File.Exists(sqlcmd & ".args"))
+        Finally
+            Environment.CurrentDirectory = workingFolder
+        End Try
+        Assert.Contains("@rolename = N'dbcreator'", IO.File.ReadAllText(sqlcmd & ".args"))
     End Sub
 
     <Fact>
