@@ -404,7 +404,11 @@ Public MustInherit Class InstallableComponentBase
                                          RefreshLocalFileData(OnlineVersion)
 
                                          _isDownloading = False
-                                         RaiseEvent AfterDownloadSuccessfull(Me, EventArgs.Empty)
+                                         If webdl.DialogResult = DialogResult.OK Then
+                                            RaiseEvent AfterDownloadSuccessfull(Me, EventArgs.Empty)
+                                         Else
+                                            RaiseEvent AfterDownloadFailed(Me, New InstallableComponentOperationFailedEventArgs(New Exception("the download did not complete")))
+                                         End If
                                       End Sub
       Catch ex As Exception
          Log.Error(ex)

@@ -41,6 +41,25 @@ Public Class OnlineTests
         WaitFor(Function() done)
         Assert.True(component.canInstall)
         Assert.Equal("8.0.8.0", component.LocalVersion.Version)
+
+        ' Closing the download window before the download has ended cancels it.
+        Dim outcome = ""
+        AddHandler component.AfterDownloadSuccessfull, Sub() outcome = "downloaded"
+        AddHandler component.AfterDownloadFailed, Sub() outcome = "failed"
+        component.Download()
+        Application.OpenForms.OfType(Of Forms.WebDownload)().Single().Close()
+        Assert.Equal("failed", outcome)
+
+        ' A version picked from the list, as the panel's list sets it, then downloaded.
+        Dim studio As New SQLMMComponent
+        Dim version = studio.OnlineVersions.First()
+        IO.File.Delete(IO.Path.Combine(SetupDir, version.Filename))
+        studio.OnlineVersion = version
+        Dim studioDone = False
+        AddHandler studio.AfterDownloadSuccessfull, Sub() studioDone = True
+        studio.Download(version)
+        WaitFor(Function() studioDone)
+        Assert.True(studio.canInstall)
     End Sub
 
     <Fact>

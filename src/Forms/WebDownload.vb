@@ -5,6 +5,7 @@ Namespace Forms
     ''' <summary>
     ''' Shows the progress of one download. The file is written under a temporary name and takes
     ''' its own name only once complete, so a failed or cancelled download leaves nothing behind.
+    ''' DialogResult is OK once the download has completed.
     ''' </summary>
     Public Class WebDownload
         ''' <summary>
@@ -39,9 +40,10 @@ Namespace Forms
             If e.Error Is Nothing AndAlso Not e.Cancelled Then
                 IO.File.Delete(_FileName)
                 IO.File.Move(PartFileName, _FileName)
+                DialogResult = DialogResult.OK
             Else
                 IO.File.Delete(PartFileName)
-                If e.Error IsNot Nothing Then MessageBox.Show(e.Error.Message, Text, MessageBoxButtons.OK, MessageBoxIcon.Error)
+                If e.Error IsNot Nothing AndAlso Not e.Cancelled Then MessageBox.Show(e.Error.Message, Text, MessageBoxButtons.OK, MessageBoxIcon.Error)
             End If
             If AutoClose AndAlso Not IsDisposed Then Close()
         End Sub
