@@ -65,7 +65,7 @@ Public Class InstallableVersion : Implements IComparable
     End Function
 
     Public Shared Function CompareVersion(Version1 As String, Version2 As String) As Integer
-        If String.IsNullOrWhiteSpace(Version1) And String.IsNullOrWhiteSpace(Version2) Then Return -1
+        If String.IsNullOrWhiteSpace(Version1) And String.IsNullOrWhiteSpace(Version2) Then Return 0
         If String.IsNullOrWhiteSpace(Version1) And Not String.IsNullOrWhiteSpace(Version2) Then Return -1
         If Not String.IsNullOrWhiteSpace(Version1) And String.IsNullOrWhiteSpace(Version2) Then Return 1
 
@@ -78,11 +78,11 @@ Public Class InstallableVersion : Implements IComparable
             Dim v2 As New Version(Version2)
             Return v1.CompareTo(v2)
         Catch
-            ' System.Version needs at least two parts, so "17" against "16" is handled here as
-            ' integers.
+            ' System.Version needs at least two parts, so a single number such as "17" is read
+            ' here as "17.0".
             Try
-                Dim v1 As Integer = Integer.Parse(Version1)
-                Dim v2 As Integer = Integer.Parse(Version2)
+                Dim v1 As New Version(If(Version1.Contains("."), Version1, Version1 & ".0"))
+                Dim v2 As New Version(If(Version2.Contains("."), Version2, Version2 & ".0"))
                 Return v1.CompareTo(v2)
             Catch ex2 As Exception
                 ' Identical unparseable strings compare as equal.
@@ -109,7 +109,7 @@ Public Class InstallableVersion : Implements IComparable
     End Operator
 
     Public Shared Operator <>(V1 As InstallableVersion, V2 As InstallableVersion) As Boolean
-        Return V1.CompareVersionTo(V2) <> 0
+        Return Not V1 = V2
     End Operator
 
     Public Shared Operator <(V1 As InstallableVersion, V2 As InstallableVersion) As Boolean

@@ -26,12 +26,18 @@ Public Class RuleTests
     Public Sub VersionsCompareAsNumbersOrByDateWhereOneHasAnX()
         Assert.True(New InstallableVersion("1.10") > New InstallableVersion("1.9"))
         Assert.True(New InstallableVersion("17") > New InstallableVersion("16"))
+        Assert.True(New InstallableVersion("17") > New InstallableVersion("16.5"))
+        Assert.True(New InstallableVersion("16.5") < New InstallableVersion("17"))
         Dim older As New InstallableVersion("16.X", New Date(2016, 1, 1))
         Dim newer As New InstallableVersion("16.5", New Date(2017, 1, 1))
         Assert.True(older < newer)
         Assert.Equal(1, older.CompareVersionTo(Nothing))
         Assert.Equal(-1, InstallableVersion.CompareVersion("", "1.0"))
         Assert.Equal(1, InstallableVersion.CompareVersion("1.0", " "))
+        Assert.Equal(0, InstallableVersion.CompareVersion("", " "))
+        Dim none As InstallableVersion = Nothing
+        Assert.False(none <> none)
+        Assert.True(none <> older)
         Assert.Equal(0, InstallableVersion.CompareVersion("beta", "beta"))
     End Sub
 
