@@ -31,10 +31,14 @@ Public Class NetTimeComponent
     Public Overrides Sub RefreshInstallationData()
         Dim ProgDir As New DirectoryInfo(Environment.GetFolderPath(Environment.SpecialFolder.ProgramFilesX86) & "\NetTime")
         ' Only the folder's existence decides isInstalled; the version comes from NetTime.exe
-        ' inside it.
+        ' inside it, and without NetTime.exe there is no version.
         If ProgDir.Exists Then
             isInstalled = True
-            InstalledVersion = New InstallableVersion(Diagnostics.FileVersionInfo.GetVersionInfo(ProgDir.FullName & "\NetTime.exe").ProductVersion)
+            If File.Exists(ProgDir.FullName & "\NetTime.exe") Then
+                InstalledVersion = New InstallableVersion(Diagnostics.FileVersionInfo.GetVersionInfo(ProgDir.FullName & "\NetTime.exe").ProductVersion)
+            Else
+                InstalledVersion = Nothing
+            End If
 
         Else
             isInstalled = False

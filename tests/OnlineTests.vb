@@ -143,5 +143,17 @@ Public Class OnlineTests
         Dim removed As New CyroZaComponent
         removed.RefreshInstallationData()
         Assert.False(removed.isInstalled)
+
+        ' NetTime's program folder, left without NetTime.exe, gives no version.
+        Dim netTimeDir = Environment.GetFolderPath(Environment.SpecialFolder.ProgramFilesX86) & "\NetTime"
+        IO.Directory.CreateDirectory(netTimeDir)
+        Try
+            Dim netTime As New NetTimeComponent
+            netTime.RefreshInstallationData()
+            Assert.True(netTime.isInstalled)
+            Assert.Null(netTime.InstalledVersion)
+        Finally
+            IO.Directory.Delete(netTimeDir)
+        End Try
     End Sub
 End Class
