@@ -345,6 +345,7 @@ Public MustInherit Class InstallableComponentBase
          _isInstalling = False
          RefreshInstallationData()
          InstallerReturnCode = process.ExitCode
+         process.Dispose()
          If InstallationFailed Then
             RaiseEvent AfterInstallationFailed(Me, New InstallableComponentOperationFailedEventArgs(New Exception("the installer did not terminate successfully")))
          Else
@@ -429,9 +430,9 @@ Public MustInherit Class InstallableComponentBase
    Protected Function GetWindowsRetistryKey(registryHive As Microsoft.Win32.RegistryHive, RegistryKeyName As String, RegistryValueName As String)
       'open registry
       Try
-         Dim localpath = Microsoft.Win32.RegistryKey.OpenBaseKey(registryHive, Microsoft.Win32.RegistryView.Registry32)
-         Dim uninstallkey = localpath.OpenSubKey(RegistryKeyName)
-         Return uninstallkey.GetValue(RegistryValueName)
+         Using localpath = Microsoft.Win32.RegistryKey.OpenBaseKey(registryHive, Microsoft.Win32.RegistryView.Registry32), uninstallkey = localpath.OpenSubKey(RegistryKeyName)
+            Return uninstallkey.GetValue(RegistryValueName)
+         End Using
       Catch ex As Exception
          Throw
       End Try
@@ -440,7 +441,9 @@ Public MustInherit Class InstallableComponentBase
    Protected Function WindowsRegistryKeyExists(registryHive As Microsoft.Win32.RegistryHive, RegistryKeyName As String) As Boolean
       'open registry
       Try
-         Return Not Microsoft.Win32.RegistryKey.OpenBaseKey(registryHive, Microsoft.Win32.RegistryView.Registry32).OpenSubKey(RegistryKeyName) Is Nothing
+         Using localpath = Microsoft.Win32.RegistryKey.OpenBaseKey(registryHive, Microsoft.Win32.RegistryView.Registry32), key = localpath.OpenSubKey(RegistryKeyName)
+            Return Not key Is Nothing
+         End Using
       Catch ex As Exception
          Return False
       End Try
@@ -449,7 +452,9 @@ Public MustInherit Class InstallableComponentBase
    Protected Function WindowsRetistryKeyExists(registryHive As Microsoft.Win32.RegistryHive, RegistryKeyName As String, RegistryValueName As String) As Boolean
       'open registry
       Try
-         Return Not Microsoft.Win32.RegistryKey.OpenBaseKey(registryHive, Microsoft.Win32.RegistryView.Registry32).OpenSubKey(RegistryKeyName).GetValue(RegistryValueName) Is Nothing
+         Using localpath = Microsoft.Win32.RegistryKey.OpenBaseKey(registryHive, Microsoft.Win32.RegistryView.Registry32), key = localpath.OpenSubKey(RegistryKeyName)
+            Return Not key.GetValue(RegistryValueName) Is Nothing
+         End Using
       Catch ex As Exception
          Return False
       End Try
