@@ -86,6 +86,9 @@ Public Class SQLMMComponent
             ElseIf System.IO.File.Exists(IO.Path.Combine(startMenudir, "Programs\Microsoft SQL Server Tools 18\Microsoft SQL Server Management Studio 18.lnk")) Then
                 Me.isInstalled = True
                 Me.InstalledVersion = New InstallableVersion(Version2019)
+            Else
+                Me.isInstalled = False
+                Me.InstalledVersion = Nothing
             End If
 
         Catch ex As Exception
