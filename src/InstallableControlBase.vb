@@ -188,8 +188,11 @@ Public Class InstallableControlBase
                 _InstallableComponent.Download()
             End If
 
-            AddHandler _InstallableComponent.AfterDownloadFailed, Sub(a, b) RefreshProperties()
-            AddHandler _InstallableComponent.AfterDownloadSuccessfull, Sub(a, b) RefreshProperties()
+            ' Removed first, so repeated clicks keep one handler each.
+            RemoveHandler _InstallableComponent.AfterDownloadFailed, AddressOf OnGenericRefreshPropertiesEvent
+            RemoveHandler _InstallableComponent.AfterDownloadSuccessfull, AddressOf OnGenericRefreshPropertiesEvent
+            AddHandler _InstallableComponent.AfterDownloadFailed, AddressOf OnGenericRefreshPropertiesEvent
+            AddHandler _InstallableComponent.AfterDownloadSuccessfull, AddressOf OnGenericRefreshPropertiesEvent
 
         End If
     End Sub
@@ -256,12 +259,13 @@ Public Class InstallableControlBase
 
         ' The three refreshes run in this order: installation data, then local files for the
         ' current online version, then online data. A failure skips the later ones but is
-        ' swallowed, so handlers are still attached and the panel still draws.
+        ' logged and swallowed, so handlers are still attached and the panel still draws.
         Try
             _InstallableComponent.RefreshInstallationData()
             _InstallableComponent.RefreshLocalFileData(_InstallableComponent.OnlineVersion)
             _InstallableComponent.RefreshOnlineData()
         Catch ex As Exception
+            Logging.Logging.Error(ex)
 
         End Try
 
