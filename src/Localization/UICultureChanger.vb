@@ -146,7 +146,7 @@ Namespace Localization
                   Try
                      ' A user control derived from another one also gets the base type's
                      ' resources, applied to the same instance.
-                     ApplyCultureToControl(Control, Control.GetType.BaseType, GetResourceManager(type.BaseType))
+                     ApplyCultureToControl(Control, type.BaseType, GetResourceManager(type.BaseType))
                   Catch
                   End Try
                End If
