@@ -77,7 +77,7 @@ Namespace Forms
                e.Graphics.DrawLine(ArrowPen, x1, y1, x2, y2)
             Case System.Windows.Forms.ArrowDirection.Right
 
-               x1 = rhtnearest : x2 = Width
+               x1 = 0 : x2 = Width - rhtnearest
                y1 = Height / 2 : y2 = Height / 2
                e.Graphics.DrawLine(ArrowPen, x1, y1, x2, y2)
 
@@ -114,6 +114,7 @@ Namespace Forms
                y1 = Height - _ArrowHeadSize : y2 = Height - lftnearest
                e.Graphics.DrawLine(ArrowPen, x1, y1, x2, y2)
          End Select
+         ArrowPen.Dispose()
       End Sub
    End Class
 End Namespace

@@ -24,7 +24,9 @@ Namespace Localization
       Public Function GetAplicableCulture() As Globalization.CultureInfo
          Dim cul = My.Application.UICulture
          Dim ManifestResourceName = GetResourceFileName(cul)
-         If (MainAssembly.GetManifestResourceStream(_contextTypeInfo, ManifestResourceName) Is Nothing = False) Then
+         Dim ManifestStream = MainAssembly.GetManifestResourceStream(_contextTypeInfo, ManifestResourceName)
+         If (ManifestStream Is Nothing = False) Then
+            ManifestStream.Dispose()
             Return cul
          Else
             Try

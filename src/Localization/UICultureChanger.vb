@@ -101,7 +101,7 @@ Namespace Localization
             Dim ResourceManager = GetResourceManager(Form.GetType)
 
             'localizing the form itself
-            ResourceManager.ApplyResources(Form, Form.Name)
+            ResourceManager.ApplyResources(Form, "$this")
 
             'If the .Text property was set but the invariant culture name for the Text property was empty, the Text property of the form doesn't get set temporary to empty
             Dim Text = ResourceManager.GetString("$this.Text")
@@ -222,7 +222,7 @@ Namespace Localization
          ' base's resources.
          GetResourceManager(fndComponent.FieldInfo.DeclaringType).ApplyResources(fndComponent.Object, fName)
          'If the object has components, localize them recursive
-         For Each lComponent In GetComponents(fndComponent, fndComponent.GetType)
+         For Each lComponent In GetComponents(fndComponent.Object, fndComponent.Object.GetType)
             Try
                ApplyCultureToComponent(lComponent)
             Catch
