@@ -54,6 +54,21 @@ Public Class RuleTests
     End Sub
 
     <Fact>
+    Public Sub ThresholdSetInCodeWritesTheLogFileWithoutASwitch()
+        Logging.Logging.LoggingThreshold = Logging.Logging.LoggingLevel.Debug
+        Try
+            ' The test host has no entry assembly, so the log file takes the fallback name.
+            IO.Directory.CreateDirectory(IO.Path.GetDirectoryName(Logging.Logging.LogFileName))
+            Logging.Logging.SetUpDefaultListeners()
+            Dim message = "no object follows " & Guid.NewGuid().ToString()
+            Logging.Logging.GetLogger("Test").Info(message, Nothing)
+            Assert.Contains(vbTab & message & vbCrLf & vbCrLf, IO.File.ReadAllText(Logging.Logging.LogFileName))
+        Finally
+            Logging.Logging.LoggingThreshold = Logging.Logging.LoggingLevel.None
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub LogFileRollsOverOncePastItsSize()
         Dim file = IO.Path.GetTempFileName()
         Dim listener As New RollingFileTraceListener(file)

@@ -60,7 +60,7 @@ Namespace Logging
 			End If
 		End Sub
 		''' <summary>
-		''' obj must not be Nothing, since obj.ToString would throw.
+		''' obj may be Nothing, which writes an empty text.
 		''' </summary>
 		Private Sub Write(ByVal obj As Object, ByVal category As String, ByVal LoggingLevel As Logging.LoggingLevel)
 			If Me.isAboveThreshold(LoggingLevel) Then
@@ -74,15 +74,15 @@ Namespace Logging
 				LogText.Append(vbTab)
 				LogText.Append(GetCallerName)
 				LogText.Append(vbTab)
-				LogText.Append(obj.ToString)
+				LogText.Append(obj)
 				LogText.Append(vbCrLf)
 
 				Trace.Write(LogText.ToString, category)
 			End If
 		End Sub
 		''' <summary>
-		''' The message goes on the first line and obj.ToString on the next, so the object text can
-		''' span several lines.
+		''' The message goes on the first line and the object's text on the next, so the object text
+		''' can span several lines.
 		''' </summary>
 		Private Sub Write(ByVal message As String, ByVal obj As Object, ByVal category As String, ByVal LoggingLevel As Logging.LoggingLevel)
 			If Me.isAboveThreshold(LoggingLevel) Then
@@ -98,7 +98,7 @@ Namespace Logging
 				LogText.Append(vbTab)
 				LogText.Append(message)
 				LogText.Append(vbCrLf)
-				LogText.Append(obj.ToString)
+				LogText.Append(obj)
 				LogText.Append(vbCrLf)
 
 				Trace.Write(LogText.ToString, category)
@@ -268,7 +268,7 @@ Namespace Logging
 			Logging.InitialSetupDone = True
 			' At level None no listener and no handlers are added, so neither start nor exit lines
 			' appear.
-			If GetCurrentLogLevel() = LoggingLevel.None Then Exit Sub
+			If LoggingThreshold = LoggingLevel.None Then Exit Sub
 
 			Dim rft = New RollingFileTraceListener(_LogFileName)
 			' Flushing each write keeps lines on disk if the process dies right after.
@@ -285,7 +285,7 @@ Namespace Logging
 			If Logging.InitialSetupDone Then Exit Sub
 
 			Logging.InitialSetupDone = True
-			If GetCurrentLogLevel() = LoggingLevel.None Then Exit Sub
+			If LoggingThreshold = LoggingLevel.None Then Exit Sub
 
 			Dim fi = New Io.FileInfo(System.Reflection.Assembly.GetEntryAssembly.Location)
 			' loggingPath is joined without a separator, so it must end with one: "D:\Logs\" and
