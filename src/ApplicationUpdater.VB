@@ -1,7 +1,5 @@
 Imports System.Reflection
 Imports System.IO
-Imports System.Security
-Imports System.Security.Permissions
 
 ''' <summary>
 ''' Uses a helper to update the application

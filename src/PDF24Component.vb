@@ -1,8 +1,4 @@
-Imports System.ComponentModel
-Imports System.ComponentModel.Design.ObjectSelectorEditor
 Imports System.IO
-Imports System.IO.Compression
-Imports System.IO.Packaging
 
 Public Class PDF24Component
     Inherits InstallableComponentBase

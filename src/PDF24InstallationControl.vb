@@ -1,6 +1,3 @@
-Imports System.ComponentModel.Design.ObjectSelectorEditor
-
-
 Public Class PDF24InstallationControl
     Inherits InstallableControlBase
 

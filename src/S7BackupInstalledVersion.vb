@@ -1,5 +1,3 @@
-Imports QuameVik.Helper
-
 Public Class S7BackupInstalledVersion
    Inherits InstallableVersion
    Public Sub New()
