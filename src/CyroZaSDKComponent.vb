@@ -27,7 +27,7 @@ Public Class CyroZaSDKComponent
             ' with downloading disabled.
             _OnlineVersions.Clear()
             ' Descending order puts the newest release first.
-            For Each Release In List.OrderByDescending(Function(a) CType(a, InstallableVersion))
+            For Each Release In List.OrderByDescending(Function(a) a)
                 _OnlineVersions.Add(Release)
             Next
             Me.canDownload = OnlineVersions.Count > 0

@@ -109,10 +109,8 @@ Public Class InstallableControlBase
         ' against.
         If _InstallableComponent.InstalledVersion Is Nothing Then
             TextBoxVersion.BackColor = SystemColors.Control
-            TextBoxVersion.BackColor = SystemColors.Control
             TextBoxVersionState.Visible = False
         ElseIf (_InstallableComponent.LocalVersion Is Nothing) And (_InstallableComponent.OnlineVersion Is Nothing) Then
-            TextBoxVersion.BackColor = SystemColors.Control
             TextBoxVersion.BackColor = SystemColors.Control
             TextBoxVersionState.Visible = False
         Else
@@ -231,9 +229,7 @@ Public Class InstallableControlBase
     ''' Nothing sender, and handlers must marshal to the UI themselves.
     ''' </summary>
     Private Shared Sub DoInternetCheck()
-        Dim internetIsconnected As Boolean = Network.NetTools.IsInternetConnected()
-
-        _isInternetConnected = internetIsconnected
+        _isInternetConnected = Network.NetTools.IsInternetConnected()
 
         If isInternetConnected Then
             Logging.Logging.Info("Internet Access detected")

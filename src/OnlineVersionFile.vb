@@ -39,8 +39,7 @@ Public Class OnlineVersionFile
         ByVal cert As X509Certificate, ByVal chain As X509Chain,
         ByVal [error] As SslPolicyErrors) As Boolean
         'If no error, validate certificate
-        Dim validate As Boolean = ([error] = SslPolicyErrors.None)
-        Return validate
+        Return [error] = SslPolicyErrors.None
     End Function
 
     Private Sub RefreshDataFromOnline()
@@ -100,8 +99,7 @@ Public Class OnlineVersionFile
 
     Public Function TryGetData(AppID As String, DataName As String, ByRef data As String) As Boolean
         Dim dataRow As DataRow = Nothing
-        Dim res = TryGetData(AppID, dataRow)
-        If Not res Then
+        If Not TryGetData(AppID, dataRow) Then
             Return False
         Else
             Try

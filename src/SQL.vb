@@ -103,7 +103,7 @@ Public Class SQLMMComponent
                 Exit Sub
             End If
             Dim onlineVersion = DirectCast(version, OnlineVersion)
-            Dim fn As New IO.FileInfo(String.Concat(InstallerBaseDir.FullName, String.Format("\{0}", onlineVersion.Filename)))
+            Dim fn As New IO.FileInfo(InstallerBaseDir.FullName & "\" & onlineVersion.Filename)
             If fn.Exists Then MyBase.InstallerFileName = fn Else MyBase.InstallerFileName = Nothing
             Me.canInstall = MyBase.InstallerFileName.Exists
             Me.LocalVersion = Nothing
@@ -208,7 +208,7 @@ Public Class SQLComponent
                 Exit Sub
             End If
             Dim onlineVersion = DirectCast(version, OnlineVersion)
-            Dim fn As New IO.FileInfo(String.Concat(InstallerBaseDir.FullName, String.Format("\{0}", onlineVersion.Filename)))
+            Dim fn As New IO.FileInfo(InstallerBaseDir.FullName & "\" & onlineVersion.Filename)
             If fn.Exists Then MyBase.InstallerFileName = fn Else MyBase.InstallerFileName = Nothing
             Me.canInstall = MyBase.InstallerFileName.Exists
             Me.LocalVersion = Nothing
