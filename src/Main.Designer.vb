@@ -55,7 +55,7 @@ Partial Class Main
         Me.LinkLabel7 = New System.Windows.Forms.LinkLabel()
         Me.GroupBox5 = New System.Windows.Forms.GroupBox()
         Me.LinkLabel6 = New System.Windows.Forms.LinkLabel()
-        Me.TeamViewerInstallationControl1 = New QuameVik.AnydeskInstallationControl()
+        Me.AnydeskInstallationControl1 = New QuameVik.AnydeskInstallationControl()
         Me.GroupBoxPDF = New System.Windows.Forms.GroupBox()
         Me.LinkLabel5 = New System.Windows.Forms.LinkLabel()
         Me.PdF24InstallationControl1 = New QuameVik.PDF24InstallationControl()
@@ -308,7 +308,7 @@ Partial Class Main
         'GroupBox5
         '
         Me.GroupBox5.Controls.Add(Me.LinkLabel6)
-        Me.GroupBox5.Controls.Add(Me.TeamViewerInstallationControl1)
+        Me.GroupBox5.Controls.Add(Me.AnydeskInstallationControl1)
         resources.ApplyResources(Me.GroupBox5, "GroupBox5")
         Me.GroupBox5.Name = "GroupBox5"
         Me.GroupBox5.TabStop = False
@@ -319,10 +319,10 @@ Partial Class Main
         Me.LinkLabel6.Name = "LinkLabel6"
         Me.LinkLabel6.TabStop = True
         '
-        'TeamViewerInstallationControl1
+        'AnydeskInstallationControl1
         '
-        resources.ApplyResources(Me.TeamViewerInstallationControl1, "TeamViewerInstallationControl1")
-        Me.TeamViewerInstallationControl1.Name = "TeamViewerInstallationControl1"
+        resources.ApplyResources(Me.AnydeskInstallationControl1, "AnydeskInstallationControl1")
+        Me.AnydeskInstallationControl1.Name = "AnydeskInstallationControl1"
         '
         'GroupBoxPDF
         '
@@ -494,7 +494,7 @@ Partial Class Main
     Friend WithEvents PdF24InstallationControl1 As QuameVik.PDF24InstallationControl
     Friend WithEvents LabelNoInternet As System.Windows.Forms.Label
     Friend WithEvents GroupBox5 As System.Windows.Forms.GroupBox
-    Friend WithEvents TeamViewerInstallationControl1 As QuameVik.AnydeskInstallationControl
+    Friend WithEvents AnydeskInstallationControl1 As QuameVik.AnydeskInstallationControl
     Friend WithEvents ButtonNewVersion As System.Windows.Forms.Button
     Friend WithEvents CultureSelectionButton1 As QuameVik.Forms.CultureSelectionButton
     Friend WithEvents ButtonNeedsAdminAccess As Button

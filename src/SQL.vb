@@ -221,9 +221,9 @@ Public Class SQLComponent
     Public Shared Sub SetStandardUserPermission()
 
         Try
-            Dim myFile As String = "-S .\GRAPHPIC -Q ""declare @UserName nvarchar(128) set @UserName = suser_sname(0x01020000000000052000000021020000)EXEC master..sp_addsrvrolemember @loginame = @UserName, @rolename = N'dbcreator'"""
+            Dim arguments As String = "-S .\GRAPHPIC -Q ""declare @UserName nvarchar(128) set @UserName = suser_sname(0x01020000000000052000000021020000)EXEC master..sp_addsrvrolemember @loginame = @UserName, @rolename = N'dbcreator'"""
 
-            Dim sqlCMDStart As New System.Diagnostics.ProcessStartInfo("sqlcmd.exe", myFile)
+            Dim sqlCMDStart As New System.Diagnostics.ProcessStartInfo("sqlcmd.exe", arguments)
 
             sqlCMDStart.Verb = "runas"
             System.Diagnostics.Process.Start(sqlCMDStart)

@@ -16,7 +16,7 @@ Public Class Windows64BitRequirement
 
     End Sub
 
-    Private Sub WindowsVersionRequrement_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub Windows64BitRequirement_Load(sender As Object, e As EventArgs) Handles MyBase.Load
 
     End Sub
 End Class
