@@ -185,13 +185,6 @@ Public Class InstallableControlBase
             Else
                 _InstallableComponent.Download()
             End If
-
-            ' Removed first, so repeated clicks keep one handler each.
-            RemoveHandler _InstallableComponent.AfterDownloadFailed, AddressOf OnGenericRefreshPropertiesEvent
-            RemoveHandler _InstallableComponent.AfterDownloadSuccessfull, AddressOf OnGenericRefreshPropertiesEvent
-            AddHandler _InstallableComponent.AfterDownloadFailed, AddressOf OnGenericRefreshPropertiesEvent
-            AddHandler _InstallableComponent.AfterDownloadSuccessfull, AddressOf OnGenericRefreshPropertiesEvent
-
         End If
     End Sub
 
